@@ -232,8 +232,8 @@ Public Class frmGridView
                 Select Case e.KeyChar
                     Case "0"c To "9"c : Exit Select ' numerais
                     Case Is = ","c
-                        ' condição para permitir apenas um "."
-                        If InStr(txtPreco.Text, ".") <> 0 Then e.Handled = True
+                        ' condição para permitir apenas um ","
+                        If InStr(txtPreco.Text, ",") <> 0 Then e.Handled = True
                     Case Is = ControlChars.Back : Exit Select ' backspace
                     Case Else : e.Handled = True ' não permite digitar
                 End Select

@@ -135,6 +135,7 @@ Public Class FrmGridViewTests
             Assert.False(Aceita(3, "1", key))
         Next
         Assert.True(Aceita(4, "1", ","c))
+        Assert.False(Aceita(4, "1,", ","c))
         Assert.False(Aceita(4, "1", "a"c))
         Assert.False(Aceita(4, "1", "."c))
     End Sub
