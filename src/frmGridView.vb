@@ -167,8 +167,9 @@ Public Class frmGridView
                 Dim quantidade As Integer
                 Dim preco As Double
 
-                ' A DBNull cell becomes 0 so the conversion to Integer below does not fail.
-                If IsDBNull(dgvDados.Rows(e.RowIndex).Cells(3).Value) Then dgvDados.Rows(e.RowIndex).Cells(3).Value = 0
+                ' An empty cell (DBNull, or "" as the grid hands back under Mono) becomes 0 so the
+                ' conversion to Integer below does not fail.
+                If IsDBNull(dgvDados.Rows(e.RowIndex).Cells(3).Value) OrElse CStr(dgvDados.Rows(e.RowIndex).Cells(3).Value) = "" Then dgvDados.Rows(e.RowIndex).Cells(3).Value = 0
 
                 quantidade = dgvDados.Rows(e.RowIndex).Cells(3).Value
                 dgvDados.Tag = quantidade
@@ -179,7 +180,7 @@ Public Class frmGridView
                     quantidade = dgvDados.Tag
                 End If
 
-                If IsDBNull(dgvDados.Rows(e.RowIndex).Cells(4).Value) Then dgvDados.Rows(e.RowIndex).Cells(4).Value = 0.0
+                If IsDBNull(dgvDados.Rows(e.RowIndex).Cells(4).Value) OrElse CStr(dgvDados.Rows(e.RowIndex).Cells(4).Value) = "" Then dgvDados.Rows(e.RowIndex).Cells(4).Value = 0.0
 
                 preco = dgvDados.Rows(e.RowIndex).Cells(4).Value
                 dgvDados.Tag = preco

@@ -125,6 +125,17 @@ Public Class FrmGridViewTests
     End Sub
 
     <Fact>
+    Public Sub QuantidadeApagadaViraZero()
+        Tecla(Keys.F7)
+        Editar(0, 3, "2")
+        Editar(0, 4, "12,25")
+        Editar(0, 3, "")
+        Assert.Equal("0", Celula(0, 3))
+        Assert.Equal("0,00", Celula(0, 5))
+        Assert.Equal("0,00", total.Text)
+    End Sub
+
+    <Fact>
     Public Sub FiltroDeTeclas()
         Tecla(Keys.F7)
         For Each key In "09" & ControlChars.Back
