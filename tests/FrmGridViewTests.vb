@@ -42,6 +42,13 @@ Public Class FrmGridViewTests
         grid.EndEdit()
     End Sub
 
+    ' Adds a line by F7 and types its quantity and price.
+    Private Sub Linha(quantidade As String, preco As String)
+        Tecla(Keys.F7)
+        Editar(grid.RowCount - 1, 3, quantidade)
+        Editar(grid.RowCount - 1, 4, preco)
+    End Sub
+
     ' Types one key into the cell being edited, and tells whether the filter took it.
     Private Function Aceita(column As Integer, text As String, key As Char) As Boolean
         grid.CurrentCell = grid.Rows(0).Cells(column)
@@ -90,12 +97,8 @@ Public Class FrmGridViewTests
 
     <Fact>
     Public Sub RemoverPorBotaoEF8SomaDeNovo()
-        Tecla(Keys.F7)
-        Editar(0, 3, "3")
-        Editar(0, 4, "1,5")
-        Tecla(Keys.F7)
-        Editar(1, 3, "2")
-        Editar(1, 4, "12,25")
+        Linha("3", "1,5")
+        Linha("2", "12,25")
 
         grid.CurrentCell = grid.Rows(0).Cells(0)
         Clicar("btnRemover")
@@ -113,22 +116,16 @@ Public Class FrmGridViewTests
 
     <Fact>
     Public Sub EditarQuantidadeEPrecoCalculaTotais()
-        Tecla(Keys.F7)
-        Editar(0, 3, "3")
-        Editar(0, 4, "1,5")
+        Linha("3", "1,5")
         Assert.Equal("4,50", Celula(0, 5))
-        Tecla(Keys.F7)
-        Editar(1, 3, "2")
-        Editar(1, 4, "12,25")
+        Linha("2", "12,25")
         Assert.Equal("24,50", Celula(1, 5))
         Assert.Equal("29,00", total.Text)
     End Sub
 
     <Fact>
     Public Sub QuantidadeApagadaViraZero()
-        Tecla(Keys.F7)
-        Editar(0, 3, "2")
-        Editar(0, 4, "12,25")
+        Linha("2", "12,25")
         Editar(0, 3, "")
         Assert.Equal("0", Celula(0, 3))
         Assert.Equal("0,00", Celula(0, 5))
