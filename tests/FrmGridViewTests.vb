@@ -35,10 +35,15 @@ Public Class FrmGridViewTests
         CType(form.Controls(botao), Button).PerformClick()
     End Sub
 
-    Private Sub Editar(row As Integer, column As Integer, text As String)
+    ' Opens the cell for editing and puts the text in its editing control.
+    Private Sub Digitar(row As Integer, column As Integer, text As String)
         grid.CurrentCell = grid.Rows(row).Cells(column)
         grid.BeginEdit(True)
         grid.EditingControl.Text = text
+    End Sub
+
+    Private Sub Editar(row As Integer, column As Integer, text As String)
+        Digitar(row, column, text)
         grid.EndEdit()
     End Sub
 
@@ -51,9 +56,7 @@ Public Class FrmGridViewTests
 
     ' Types one key into the cell being edited, and tells whether the filter took it.
     Private Function Aceita(column As Integer, text As String, key As Char) As Boolean
-        grid.CurrentCell = grid.Rows(0).Cells(column)
-        grid.BeginEdit(True)
-        grid.EditingControl.Text = text
+        Digitar(0, column, text)
         Dim args As New KeyPressEventArgs(key)
         Raise(grid.EditingControl, "OnKeyPress", args)
         grid.CancelEdit()
