@@ -133,7 +133,7 @@ Public Class frmGridView
     End Sub
 
     Private Sub CalculaSomaTotal()
-        Dim i As Byte
+        Dim i As Integer
 
         ' The text box doubles as the accumulator for column 5. For example, "12.50" plus "3.00"
         ' gives 15.5, shown as "15.50".

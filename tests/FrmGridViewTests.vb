@@ -96,6 +96,12 @@ Public Class FrmGridViewTests
         Clicar("btnRemover")
         Tecla(Keys.F7)
         Assert.Equal("4", Celula(2, 0))
+
+        ' Past 256 lines the total is still summed.
+        While grid.RowCount < 257
+            Tecla(Keys.F7)
+        End While
+        Assert.Equal("0,00", total.Text)
     End Sub
 
     <Fact>
