@@ -153,6 +153,9 @@ Public Class frmGridView
         quantidade = dgvDados.Rows(e.RowIndex).Cells(3).Value
         preco = dgvDados.Rows(e.RowIndex).Cells(4).Value
 
+        ' guarda a quantidade anterior, que CellEndEdit restaura se a nova não for maior que zero
+        dgvDados.Tag = quantidade
+
         ' Refreshes the line total from the current quantity and price before the cell is edited.
         dgvDados.Rows(e.RowIndex).Cells(5).Value = (quantidade * preco).ToString("#,##0.00")
 
@@ -172,7 +175,6 @@ Public Class frmGridView
                 If IsDBNull(dgvDados.Rows(e.RowIndex).Cells(3).Value) OrElse CStr(dgvDados.Rows(e.RowIndex).Cells(3).Value) = "" Then dgvDados.Rows(e.RowIndex).Cells(3).Value = 0
 
                 quantidade = dgvDados.Rows(e.RowIndex).Cells(3).Value
-                dgvDados.Tag = quantidade
 
                 ' para impedir digitar quantidade negativa.
                 If (quantidade <= 0) Then

@@ -133,12 +133,14 @@ Public Class FrmGridViewTests
     End Sub
 
     <Fact>
-    Public Sub QuantidadeApagadaViraZero()
+    Public Sub QuantidadeZeroOuApagadaVoltaAAnterior()
         Linha("2", "12,25")
-        Editar(0, 3, "")
-        Assert.Equal("0", Celula(0, 3))
-        Assert.Equal("0,00", Celula(0, 5))
-        Assert.Equal("0,00", total.Text)
+        For Each texto In {"0", ""}
+            Editar(0, 3, texto)
+            Assert.Equal("2", Celula(0, 3))
+            Assert.Equal("24,50", Celula(0, 5))
+            Assert.Equal("24,50", total.Text)
+        Next
     End Sub
 
     <Fact>
