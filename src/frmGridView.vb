@@ -87,7 +87,7 @@ Public Class frmGridView
 
         If (rowIndex >= 0) Then
             ' pega a última linha
-            linha = Enumerable.Last(Of DataGridViewRow)(dgvDados.Rows.OfType(Of DataGridViewRow))
+            linha = dgvDados.Rows.OfType(Of DataGridViewRow).Last()
             ' incrementa o campo chave 
             chavePrimaria = linha.Cells(0).Value + 1
         End If
